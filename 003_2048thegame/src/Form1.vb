@@ -46,6 +46,16 @@ Public Class Form1
     Public Nuovo_Record As Boolean
     Public Scambio_ok As Boolean
     Public Scambio_ok_Back As Boolean
+    ''' <summary>
+    ''' Score and move count saved with the undo snapshot.
+    ''' </summary>
+    Public Punteggio_Back As Integer
+    Public Mosse_Back As Integer
+    ''' <summary>
+    ''' True while a move runs, so a key or click handled by its DoEvents calls starts no second
+    ''' move on the same board.
+    ''' </summary>
+    Public Mossa_in_corso As Boolean
 
     ''' <summary>
     ''' Each goal is set to 0 once reached, so its sound plays only once.
@@ -176,12 +186,16 @@ Public Class Form1
     End Function
 
     Private Sub But_UP_Click(sender As Object, e As EventArgs) Handles But_UP.Click
+        If Mossa_in_corso Then Exit Sub
+        Mossa_in_corso = True
         ' The snapshot is taken only for a possible move, so a blocked press keeps the previous
         ' undo state.
         Move_U = Consenso_Mosse(Matrice4x4, "U")
         If Move_U = True Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio
+            Mosse_Back = mosse
         End If
 
         ' Elabora_Matrice4x4_* sets this back to True if any cell changed.
@@ -203,12 +217,17 @@ Public Class Form1
         End If
         ' The move counter goes up on every press, also when the board did not change.
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
     Private Sub But_Down_Click(sender As Object, e As EventArgs) Handles But_Down.Click
+        If Mossa_in_corso Then Exit Sub
+        Mossa_in_corso = True
         Move_D = Consenso_Mosse(Matrice4x4, "D")
         If Move_D = True Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio
+            Mosse_Back = mosse
         End If
         Scambio_ok = False
         Application.DoEvents()
@@ -224,12 +243,17 @@ Public Class Form1
             Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
     Private Sub But_R_Click(sender As Object, e As EventArgs) Handles But_R.Click
+        If Mossa_in_corso Then Exit Sub
+        Mossa_in_corso = True
         Move_R = Consenso_Mosse(Matrice4x4, "R")
         If Move_R = True Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio
+            Mosse_Back = mosse
 
         End If
         Scambio_ok = False
@@ -246,12 +270,17 @@ Public Class Form1
             Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
     Private Sub But_L_Click(sender As Object, e As EventArgs) Handles But_L.Click
+        If Mossa_in_corso Then Exit Sub
+        Mossa_in_corso = True
         Move_L = Consenso_Mosse(Matrice4x4, "L")
         If Move_L = True Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio
+            Mosse_Back = mosse
         End If
         Scambio_ok = False
         Application.DoEvents()
@@ -267,18 +296,20 @@ Public Class Form1
             Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
 
     Private Sub Back1PassoToolStrip_Click(sender As Object, e As EventArgs) Handles Back1PassoToolStrip.Click
         Copia_Matrice2048(Matrice_Back1, Matrice4x4)
+        Punteggio = Punteggio_Back
         Application.DoEvents()
 
         Visualizza_Immagine_Celle2048(Matrice4x4)
 
         Scambio_ok = Scambio_ok_Back
 
-        ' The undo restores the board and its change flag and takes back one counted move.
-        mosse -= 1
+        ' The undo restores the board, its score, its change flag and its move count.
+        mosse = Mosse_Back
     End Sub
 
     ''' <summary>
@@ -300,8 +331,10 @@ Public Class Form1
             Case Keys.Right
                 But_R.Focus()
                 Call But_R_Click(But_R, New System.EventArgs)
+            Case Else
+                Return MyBase.ProcessCmdKey(msg, keyData)
         End Select
-        ' Returning True marks every key as handled, not just the arrows, so no key reaches the
+        ' Returning True marks the arrow keys as handled; other keys go on to the form and the
         ' focused control.
         Return True
     End Function
@@ -635,14 +668,17 @@ Public Class Form1
                 Matr2048(x, y) = 1
             Next
         Next
-        ' Disables the goal already stored as the record's maximum value, so reaching it again
-        ' plays no sound.
+        ' Disables the goals up to the record's maximum value, so reaching them again plays no
+        ' sound.
         Select Case My.Settings.Max_Valore
             Case 2048
                 Obiettivi_Punteggio(0) = 0
             Case 4096
+                Obiettivi_Punteggio(0) = 0
                 Obiettivi_Punteggio(1) = 0
             Case 8192
+                Obiettivi_Punteggio(0) = 0
+                Obiettivi_Punteggio(1) = 0
                 Obiettivi_Punteggio(2) = 0
         End Select
 
@@ -858,6 +894,9 @@ Public Class Form1
         Max_Potenza_Raggiunta = 2
         Inizializza_Matrice2048(Matrice4x4)
         Random_Matrice4x4_2048(Matrice4x4)
+        Copia_Matrice2048(Matrice4x4, Matrice_Back1)
+        Punteggio_Back = 0
+        Mosse_Back = 0
         Visualizza_Immagine_Celle2048(Matrice4x4)
         Scambio_ok = True
     End Sub
@@ -920,6 +959,7 @@ Public Class Form1
             End If
 
         Next
+        AutoOn = False
     End Sub
 
     ''' <summary>
