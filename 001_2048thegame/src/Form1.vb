@@ -46,6 +46,10 @@ Public Class Form1
     Public Giocatore As String
     Public Max_Potenza_Raggiunta, Ultima_Potenza As Integer
     Public Nuovo_Record, Scambio_ok, Scambio_ok_Back As Boolean
+    ' Score and move count saved with the undo copy.
+    Public Punteggio_Back, Mosse_Back As Integer
+    ' True while a move runs, so a key or click handled by its DoEvents calls starts no second move.
+    Public Mossa_in_corso As Boolean
     Public Obiettivi_Punteggio() As Integer = {2048, 4096, 8192}
     'Suoni per ricci... (FX windows)
     Private Suono1 = New SoundPlayer("C:\Windows\Media\chord.wav")    'suona in vista win...
@@ -169,11 +173,13 @@ Public Class Form1
 
 #Region "Comandi UDLR"
     Private Sub But_UP_Click(sender As Object, e As EventArgs) Handles But_UP.Click
+        If Mossa_in_corso Then Exit Sub Else Mossa_in_corso = True
         Move_U = Consenso_Mosse(Matrice4x4, "U")
         'copia matrice.. se è possibile la mossa
         If Move_U Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio : Mosse_Back = mosse
         End If
         'altrimenti è inutile copiare la matrice....
         Scambio_ok = False : Application.DoEvents()
@@ -187,13 +193,16 @@ Public Class Form1
             verifica_Mosse(Matrice4x4) : Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
 
     Private Sub But_Down_Click(sender As Object, e As EventArgs) Handles But_Down.Click
+        If Mossa_in_corso Then Exit Sub Else Mossa_in_corso = True
         Move_D = Consenso_Mosse(Matrice4x4, "D")
         If Move_D Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio : Mosse_Back = mosse
         End If
         Scambio_ok = False : Application.DoEvents()
         Elabora_Matrice4x4_Down(Matrice4x4) : Application.DoEvents()
@@ -204,13 +213,16 @@ Public Class Form1
             verifica_Mosse(Matrice4x4) : Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
 
     Private Sub But_R_Click(sender As Object, e As EventArgs) Handles But_R.Click
+        If Mossa_in_corso Then Exit Sub Else Mossa_in_corso = True
         Move_R = Consenso_Mosse(Matrice4x4, "R")
         If Move_R Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio : Mosse_Back = mosse
         End If
         Scambio_ok = False : Application.DoEvents()
         Elabora_Matrice4x4_Right(Matrice4x4) : Application.DoEvents()
@@ -221,13 +233,16 @@ Public Class Form1
             verifica_Mosse(Matrice4x4) : Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
 
     Private Sub But_L_Click(sender As Object, e As EventArgs) Handles But_L.Click
+        If Mossa_in_corso Then Exit Sub Else Mossa_in_corso = True
         Move_L = Consenso_Mosse(Matrice4x4, "L")
         If Move_L Then
             Copia_Matrice2048(Matrice4x4, Matrice_Back1)
             Scambio_ok_Back = Scambio_ok
+            Punteggio_Back = Punteggio : Mosse_Back = mosse
         End If
         Scambio_ok = False : Application.DoEvents()
         Elabora_Matrice4x4_Left(Matrice4x4) : Application.DoEvents()
@@ -238,16 +253,18 @@ Public Class Form1
             verifica_Mosse(Matrice4x4) : Application.DoEvents()
         End If
         cambia_colore_P(sender)
+        Mossa_in_corso = False
     End Sub
 
     Private Sub Back1PassoToolStrip_Click(sender As Object, e As EventArgs) Handles Back1PassoToolStrip.Click
-        ' Only one level is stored. Repeating this restores the same board again and lowers mosse
-        ' each time. Punteggio is left as it is.
+        ' Only one level is stored. Repeating this restores the same board, score and move count
+        ' again.
         Copia_Matrice2048(Matrice_Back1, Matrice4x4)
+        Punteggio = Punteggio_Back
         Application.DoEvents()
         Visualizza_Immagine_Celle2048(Matrice4x4)
         Scambio_ok = Scambio_ok_Back
-        mosse -= 1
+        mosse = Mosse_Back
     End Sub
 #End Region
 
@@ -271,9 +288,11 @@ Public Class Form1
             Case Keys.Right
                 But_R.Focus()
                 But_R_Click(But_R, New EventArgs)
+            Case Else
+                Return MyBase.ProcessCmdKey(msg, keyData)
         End Select
-        ' Returning True for every key, not only arrows, marks it as handled, so no key reaches
-        ' the focused control.
+        ' Returning True marks the arrow keys as handled; other keys go on to the form and the
+        ' focused control.
         Return True
     End Function
 #End Region
@@ -452,9 +471,9 @@ Public Class Form1
             Case 2048
                 Obiettivi_Punteggio(0) = Nothing
             Case 4096
-                Obiettivi_Punteggio(1) = Nothing
+                Obiettivi_Punteggio(0) = Nothing : Obiettivi_Punteggio(1) = Nothing
             Case 8192
-                Obiettivi_Punteggio(2) = Nothing
+                Obiettivi_Punteggio(0) = Nothing : Obiettivi_Punteggio(1) = Nothing : Obiettivi_Punteggio(2) = Nothing
         End Select
     End Sub
 
@@ -530,7 +549,7 @@ Public Class Form1
     End Sub
 
     Function Rand_2_4() As Integer
-        Dim Ransol As New Random
+        Dim Ransol As New Random(Guid.NewGuid().GetHashCode())
         Dim Itran As Integer
         ' Four of the five entries are 2, so a new tile is 2 with probability 4/5 and 4 with
         ' probability 1/5.
@@ -640,6 +659,7 @@ Public Class Form1
         Max_Potenza_Raggiunta = 2
         Inizializza_Matrice2048(Matrice4x4)
         Random_Matrice4x4_2048(Matrice4x4) 'crea 2 elementi random
+        Copia_Matrice2048(Matrice4x4, Matrice_Back1) : Punteggio_Back = 0 : Mosse_Back = 0
         Visualizza_Immagine_Celle2048(Matrice4x4)
         Scambio_ok = True  'necessario! Dopo AzzeraToolStripMenuItem.Click setto Scambio_ok...
     End Sub
@@ -692,6 +712,7 @@ Public Class Form1
             If AutoOn = False Then Exit Sub
             If Mosse_Auto = False And z Mod 500 = 0 Then Mosse_Auto = True : But_UP_Click(But_UP, New EventArgs) : Application.DoEvents() 'forza click bottone up
         Next
+        AutoOn = False
     End Sub
 
     Private Sub Butt_Stop_Click(sender As Object, e As EventArgs) Handles Butt_Stop.Click
