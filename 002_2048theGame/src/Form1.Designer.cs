@@ -41,6 +41,11 @@ namespace _2048__the_Game {
         public bool Nuovo_Record = false;
         public bool Scambio_ok = false;
         public bool Scambio_ok_Back = false;
+        // Score and move count saved with the undo copy.
+        public int Punteggio_Back = 0;
+        public int Mosse_Back = 0;
+        // True while a move runs, so a key or click handled by its DoEvents calls starts no second move.
+        public bool Mossa_in_corso = false;
         //sounds
         System.Media.SoundPlayer Suono1 = new System.Media.SoundPlayer(@"C:\Windows\Media\chord.wav");
         System.Media.SoundPlayer Suono2 = new System.Media.SoundPlayer(@"C:\Windows\Media\tada.wav");

@@ -172,6 +172,8 @@ namespace _2048__the_Game
 
         private void But_UP_Click(System.Object sender, System.EventArgs e)
         {
+            if (Mossa_in_corso) { return; }
+            Mossa_in_corso = true;
             // The undo copy is taken only when the move will change the grid. A move that changes
             // nothing therefore keeps the last real position available for undo.
             Move_U = Consenso_Mosse(ref Matrice4x4, "U");
@@ -180,6 +182,8 @@ namespace _2048__the_Game
 
                 this.Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1);
                 Scambio_ok_Back = Scambio_ok;
+                Punteggio_Back = Punteggio;
+                Mosse_Back = mosse;
             };
 
             // Scambio_ok is cleared before the move, so afterwards it tells whether anything slid
@@ -207,16 +211,21 @@ namespace _2048__the_Game
 
             string Tags = Convert.ToString("U");
             this.cambia_colore_P(Tags);
+            Mossa_in_corso = false;
         }
 
         private void But_Down_Click(System.Object sender, System.EventArgs e)
         {
+            if (Mossa_in_corso) { return; }
+            Mossa_in_corso = true;
             Move_D = Consenso_Mosse(ref Matrice4x4, "D");
             if (Move_D)
             {
 
                 Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1);
                 Scambio_ok_Back = Scambio_ok;
+                Punteggio_Back = Punteggio;
+                Mosse_Back = mosse;
             }
             ;
 
@@ -242,16 +251,21 @@ namespace _2048__the_Game
 
             string Tags = Convert.ToString("D");
             this.cambia_colore_P(Tags);
+            Mossa_in_corso = false;
         }
 
         private void But_R_Click(System.Object sender, System.EventArgs e)
         {
+            if (Mossa_in_corso) { return; }
+            Mossa_in_corso = true;
             Move_R = Consenso_Mosse(ref Matrice4x4, "R");
             if (Move_R)
             {
 
                 Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1);
                 Scambio_ok_Back = Scambio_ok;
+                Punteggio_Back = Punteggio;
+                Mosse_Back = mosse;
             }
             ;
 
@@ -278,16 +292,21 @@ namespace _2048__the_Game
 
             string Tags = Convert.ToString("R");
             this.cambia_colore_P(Tags);
+            Mossa_in_corso = false;
         }
 
         private void But_L_Click(System.Object sender, System.EventArgs e)
         {
+            if (Mossa_in_corso) { return; }
+            Mossa_in_corso = true;
             Move_L = Consenso_Mosse(ref Matrice4x4, "L");
             if (Move_L)
             {
 
                 Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1);
                 Scambio_ok_Back = Scambio_ok;
+                Punteggio_Back = Punteggio;
+                Mosse_Back = mosse;
             };
 
             Scambio_ok = false;
@@ -310,6 +329,7 @@ namespace _2048__the_Game
 
             string Tags = Convert.ToString("L");
             this.cambia_colore_P(Tags);
+            Mossa_in_corso = false;
         }
 
         //-------------------------------------------------
@@ -318,18 +338,19 @@ namespace _2048__the_Game
 
         private void Back1PassoToolStrip_Click(System.Object sender, System.EventArgs e)
         {
-            // Undo goes back only one step. It restores the single copy, the flag that was saved
-            // with it, and removes one from the move count.
+            // Undo goes back only one step. It restores the single copy and the score, flag and
+            // move count that were saved with it.
             Copia_Matrice2048(ref Matrice_Back1, ref Matrice4x4);
+            Punteggio = Punteggio_Back;
             System.Windows.Forms.Application.DoEvents();
             Visualizza_Immagine_Celle2048(ref Matrice4x4);
             Scambio_ok = Scambio_ok_Back;
-            mosse--;
+            mosse = Mosse_Back;
         }
 
         /// <summary>
         /// The arrow keys are sent to the same handlers as the on-screen buttons. Returning true
-        /// marks every key as handled, so the form's default key processing never runs.
+        /// marks them as handled; other keys go on to the form's default key processing.
         /// </summary>
         protected override bool ProcessCmdKey(ref System.Windows.Forms.Message msg, System.Windows.Forms.Keys keyData)
         {
@@ -354,6 +375,10 @@ namespace _2048__the_Game
             {
                 But_R.Focus();
                 But_R_Click(But_R, new System.EventArgs());
+            }
+            else
+            {
+                return base.ProcessCmdKey(ref msg, keyData);
             }
 
             return true;
@@ -714,13 +739,13 @@ namespace _2048__the_Game
                 };
             }
 
-            // The milestone already stored as the record's maximum value is marked as reached, so
-            // its sound does not play again in a new game.
+            // The milestones up to the record's maximum value are marked as reached, so their
+            // sound does not play again in a new game.
             switch (Properties.Settings.Default.Max_Valore)
             {
                 case 2048: Obiettivi_Punteggio[0] = 0; break;
-                case 4096: Obiettivi_Punteggio[1] = 0; break;
-                case 8192: Obiettivi_Punteggio[2] = 0; break;
+                case 4096: Obiettivi_Punteggio[0] = 0; Obiettivi_Punteggio[1] = 0; break;
+                case 8192: Obiettivi_Punteggio[0] = 0; Obiettivi_Punteggio[1] = 0; Obiettivi_Punteggio[2] = 0; break;
             }
         }
 
@@ -848,7 +873,7 @@ namespace _2048__the_Game
 
         public int Rand_2_4()
         {
-            System.Random Randy = new System.Random();
+            System.Random Randy = new System.Random(Guid.NewGuid().GetHashCode());
             int Ret = 0;
             // A new tile is 2 with probability 4/5 and 4 with probability 1/5.
             int[] Tb = { 2, 2, 2, 2, 4 };
@@ -962,6 +987,7 @@ namespace _2048__the_Game
             Stato_eventi = System.Convert.ToByte(Stato.Azzerato); Punteggio = 0; mosse = 0; Max_Potenza_Raggiunta = 2;
             Inizializza_Matrice2048(ref Matrice4x4);
             Random_Matrice4x4_2048(ref Matrice4x4);
+            Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1); Punteggio_Back = 0; Mosse_Back = 0;
             Visualizza_Immagine_Celle2048(ref Matrice4x4);
             Scambio_ok = true;
         }
@@ -1058,6 +1084,7 @@ namespace _2048__the_Game
 
                 };
             }
+            AutoOn = false;
         }
 
         private void Butt_Stop_Click(System.Object sender, System.EventArgs e)
