@@ -1,11 +1,4 @@
 using System;
-using SD = System.Drawing;
-using SDI = System.Drawing.Imaging;
-using SW = System.Windows;
-using SWF = System.Windows.Forms;
-using SIO = System.IO;
-using SM = System.Media;
-using System.Collections.Generic;
 
 namespace _2048__the_Game {
     partial class Form1 : System.Windows.Forms.Form {

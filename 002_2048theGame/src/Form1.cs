@@ -1,10 +1,4 @@
 using System;
-using SD=System.Drawing;
-using SDI=System.Drawing.Imaging;
-using SW=System.Windows;
-using SWF=System.Windows.Forms;
-using SIO=System.IO;
-using SM=System.Media;
 
 namespace _2048__the_Game
 {
@@ -38,7 +32,7 @@ namespace _2048__the_Game
             // grid must be cleared before the first tiles are placed, because placement looks for
             // cells equal to 1.
             Inizializza_Matrice2048(ref Matrice4x4);
-            Stato_eventi = System.Convert.ToByte(Stato.Azzerato);
+            Stato_eventi = (int)Stato.Azzerato;
             System.Windows.Forms.Application.DoEvents();
 
 
@@ -184,7 +178,7 @@ namespace _2048__the_Game
                 Scambio_ok_Back = Scambio_ok;
                 Punteggio_Back = Punteggio;
                 Mosse_Back = mosse;
-            };
+            }
 
             // Scambio_ok is cleared before the move, so afterwards it tells whether anything slid
             // or merged. A new tile is added only in that case.
@@ -207,10 +201,9 @@ namespace _2048__the_Game
                 // tile.
                 this.verifica_Mosse(ref Matrice4x4);
                 System.Windows.Forms.Application.DoEvents();
-            };
+            }
 
-            string Tags = Convert.ToString("U");
-            this.cambia_colore_P(Tags);
+            this.cambia_colore_P("U");
             Mossa_in_corso = false;
         }
 
@@ -227,7 +220,6 @@ namespace _2048__the_Game
                 Punteggio_Back = Punteggio;
                 Mosse_Back = mosse;
             }
-            ;
 
             Scambio_ok = false;
             System.Windows.Forms.Application.DoEvents();
@@ -247,10 +239,9 @@ namespace _2048__the_Game
                 this.verifica_Mosse(ref Matrice4x4);
                 System.Windows.Forms.Application.DoEvents();
 
-            };
+            }
 
-            string Tags = Convert.ToString("D");
-            this.cambia_colore_P(Tags);
+            this.cambia_colore_P("D");
             Mossa_in_corso = false;
         }
 
@@ -267,7 +258,6 @@ namespace _2048__the_Game
                 Punteggio_Back = Punteggio;
                 Mosse_Back = mosse;
             }
-            ;
 
             Scambio_ok = false;
             System.Windows.Forms.Application.DoEvents();
@@ -288,10 +278,9 @@ namespace _2048__the_Game
                 this.verifica_Mosse(ref Matrice4x4);
                 System.Windows.Forms.Application.DoEvents();
 
-            };
+            }
 
-            string Tags = Convert.ToString("R");
-            this.cambia_colore_P(Tags);
+            this.cambia_colore_P("R");
             Mossa_in_corso = false;
         }
 
@@ -307,7 +296,7 @@ namespace _2048__the_Game
                 Scambio_ok_Back = Scambio_ok;
                 Punteggio_Back = Punteggio;
                 Mosse_Back = mosse;
-            };
+            }
 
             Scambio_ok = false;
             System.Windows.Forms.Application.DoEvents();
@@ -325,10 +314,9 @@ namespace _2048__the_Game
             {
                 this.verifica_Mosse(ref Matrice4x4);
                 System.Windows.Forms.Application.DoEvents();
-            };
+            }
 
-            string Tags = Convert.ToString("L");
-            this.cambia_colore_P(Tags);
+            this.cambia_colore_P("L");
             Mossa_in_corso = false;
         }
 
@@ -387,28 +375,25 @@ namespace _2048__the_Game
         public void cambia_colore_P(string tags)
         {
 
-            string Tags;
-            Tags = tags;
-
             But_L.BackColor = System.Drawing.Color.White;
             But_R.BackColor = System.Drawing.Color.White;
             But_UP.BackColor = System.Drawing.Color.White;
             But_Down.BackColor = System.Drawing.Color.White;
 
 
-            if (Tags == "L")
+            if (tags == "L")
             {
                 But_L.BackColor = System.Drawing.Color.DarkOliveGreen;
             }
-            else if (Tags == "R")
+            else if (tags == "R")
             {
                 But_R.BackColor = System.Drawing.Color.DarkOliveGreen;
             }
-            else if (Tags == "U")
+            else if (tags == "U")
             {
                 But_UP.BackColor = System.Drawing.Color.DarkOliveGreen;
             }
-            else if (Tags == "D")
+            else if (tags == "D")
             {
                 But_Down.BackColor = System.Drawing.Color.DarkOliveGreen;
             }
@@ -487,14 +472,14 @@ namespace _2048__the_Game
                                 System.Windows.Forms.Application.DoEvents();
                                 Verifica_Ultima_Potenza(Matr2048[i, j]);
 
-                            };
-                        };
+                            }
+                        }
                         if (Matr2048[i, j] == 1 && Matr2048[i - 1, j] > 1)
                         {
                             Matr2048[i, j] = Matr2048[i - 1, j];
                             Matr2048[i - 1, j] = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
 
                 }
@@ -516,7 +501,7 @@ namespace _2048__the_Game
                             Matr2048[i - 1, j] = 1;
                             IndiceX = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
                 }
             }
@@ -553,14 +538,14 @@ namespace _2048__the_Game
                                 System.Windows.Forms.Application.DoEvents();
                                 Verifica_Ultima_Potenza(Matr2048[i, j]);
 
-                            };
-                        };
+                            }
+                        }
                         if (Matr2048[i, j] == 1 && Matr2048[i + 1, j] > 1)
                         {
                             Matr2048[i, j] = Matr2048[i + 1, j];
                             Matr2048[i + 1, j] = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
 
                 }
@@ -581,7 +566,7 @@ namespace _2048__the_Game
                             Matr2048[i + 1, j] = 1;
                             IndiceX = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
                 }
             }
@@ -622,14 +607,14 @@ namespace _2048__the_Game
                                 System.Windows.Forms.Application.DoEvents();
                                 Verifica_Ultima_Potenza(Matr2048[i, j]);
 
-                            };
-                        };
+                            }
+                        }
                         if (Matr2048[i, j] == 1 && Matr2048[i, j + 1] > 1)
                         {
                             Matr2048[i, j] = Matr2048[i, j + 1];
                             Matr2048[i, j + 1] = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
 
                 }
@@ -649,7 +634,7 @@ namespace _2048__the_Game
                             Matr2048[i, j + 1] = 1;
                             IndiceX = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
                 }
             }
@@ -688,14 +673,14 @@ namespace _2048__the_Game
                                 System.Windows.Forms.Application.DoEvents();
                                 Verifica_Ultima_Potenza(Matr2048[i, j]);
 
-                            };
-                        };
+                            }
+                        }
                         if (Matr2048[i, j] == 1 && Matr2048[i, j - 1] > 1)
                         {
                             Matr2048[i, j] = Matr2048[i, j - 1];
                             Matr2048[i, j - 1] = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
 
                 }
@@ -715,7 +700,7 @@ namespace _2048__the_Game
                             Matr2048[i, j - 1] = 1;
                             IndiceX = 1;
                             Scambio_ok = true;
-                        };
+                        }
                     }
                 }
             }
@@ -736,7 +721,7 @@ namespace _2048__the_Game
                 {
                     Matr2048[i, j] = 1;
                     j++;
-                };
+                }
             }
 
             // The milestones up to the record's maximum value are marked as reached, so their
@@ -759,7 +744,7 @@ namespace _2048__the_Game
                 {
                     CopiaMatrice[i, j] = Matr2048[i, j];
                     j++;
-                };
+                }
             }
         }
 
@@ -861,11 +846,11 @@ namespace _2048__the_Game
                 // While the state is still Azzerato, the loop runs a second time and then switches
                 // the state to Avviato. A fresh or reset board therefore starts with two tiles,
                 // and every later call adds only one.
-                if (Stato_eventi != System.Convert.ToByte(Stato.Azzerato))
+                if (Stato_eventi != (int)Stato.Azzerato)
                 {
                     break;
                 }
-                Stato_eventi = System.Convert.ToByte(Stato.Avviato);
+                Stato_eventi = (int)Stato.Avviato;
                 System.Windows.Forms.Application.DoEvents();
             }
 
@@ -874,11 +859,9 @@ namespace _2048__the_Game
         public int Rand_2_4()
         {
             System.Random Randy = new System.Random(Guid.NewGuid().GetHashCode());
-            int Ret = 0;
             // A new tile is 2 with probability 4/5 and 4 with probability 1/5.
             int[] Tb = { 2, 2, 2, 2, 4 };
-            Ret = Tb[Randy.Next(0, 5)];
-            return Ret;
+            return Tb[Randy.Next(0, 5)];
         }
 
 
@@ -894,8 +877,8 @@ namespace _2048__the_Game
                 {
                     for (int j = 1; j <= 4; j++)
                     {
-                        string stinga = Convert.ToString(i) + "-" + Convert.ToString(j);
-                        if (stinga == STags)
+                        string Key = Convert.ToString(i) + "-" + Convert.ToString(j);
+                        if (Key == STags)
                         {
 
 
@@ -945,7 +928,7 @@ namespace _2048__the_Game
             // When the score beats the saved record, the name, moves and maximum value are saved
             // together with it on every refresh. The sound and the red label appear only the first
             // time, controlled by Nuovo_Record.
-            int S = Punteggio - System.Convert.ToInt32(Properties.Settings.Default.Record);
+            int S = Punteggio - Properties.Settings.Default.Record;
             if (S > 0)
             {
                 Giocatore = TextBox_Nome.Text;
@@ -969,10 +952,10 @@ namespace _2048__the_Game
 
 
             }
-            Label1.Text = "Punteggio Record: " + Convert.ToString(Properties.Settings.Default.Record);
-            Label2.Text = "Mosse: " + Convert.ToString(Properties.Settings.Default.Mosse_Rec);
-            Label3.Text = "Record di: " + Convert.ToString(Properties.Settings.Default.Nome);
-            Label4.Text = "Max_Val: " + Convert.ToString(Properties.Settings.Default.Max_Valore);
+            Label1.Text = "Punteggio Record: " + Properties.Settings.Default.Record;
+            Label2.Text = "Mosse: " + Properties.Settings.Default.Mosse_Rec;
+            Label3.Text = "Record di: " + Properties.Settings.Default.Nome;
+            Label4.Text = "Max_Val: " + Properties.Settings.Default.Max_Valore;
             TSLabel_Stato.Text = "Stato: " + "Punteggio " + Punteggio + "   Mosse " + mosse;
             this.Refresh();
             System.Windows.Forms.Application.DoEvents();
@@ -984,7 +967,7 @@ namespace _2048__the_Game
         {
             // Reset sets the state to Azzerato so that the next tile placement puts two tiles on
             // the board.
-            Stato_eventi = System.Convert.ToByte(Stato.Azzerato); Punteggio = 0; mosse = 0; Max_Potenza_Raggiunta = 2;
+            Stato_eventi = (int)Stato.Azzerato; Punteggio = 0; mosse = 0; Max_Potenza_Raggiunta = 2;
             Inizializza_Matrice2048(ref Matrice4x4);
             Random_Matrice4x4_2048(ref Matrice4x4);
             Copia_Matrice2048(ref Matrice4x4, ref Matrice_Back1); Punteggio_Back = 0; Mosse_Back = 0;
@@ -1073,7 +1056,7 @@ namespace _2048__the_Game
                 if (i % 10 == 0)
                 {
                     But_R_Click(But_R, new System.EventArgs());
-                };
+                }
                 if (AutoOn == false) { return; }
 
                 if (Mosse_Auto == false && i % 500 == 0)
@@ -1082,7 +1065,7 @@ namespace _2048__the_Game
                     But_UP_Click(But_UP, new System.EventArgs());
                     System.Windows.Forms.Application.DoEvents();
 
-                };
+                }
             }
             AutoOn = false;
         }
