@@ -80,9 +80,9 @@ Public Class Form1
         Move_D = False
 
         Inizializza_Matrice2048(Matrice4x4)
-        ' With Stato_eventi at 0, Random_Matrice4x4_2048 places two tiles instead of one, giving
-        ' the starting board.
-        Stato_eventi = 0
+        ' With Stato_eventi at Azzerato, Random_Matrice4x4_2048 places two tiles instead of one,
+        ' giving the starting board.
+        Stato_eventi = Stato.Azzerato
 
         Application.DoEvents()
         CreaSchema4X4Classic2048()
@@ -99,26 +99,25 @@ Public Class Form1
         Me.TextBox_Nome.BackColor = Color.Yellow
     End Sub
     Public Sub CreaSchema4X4Classic2048()
-        Dim top, left As Integer
+        Dim left, top As Integer
         Dim x As Integer
         Call Panel1.Controls.Clear()
         ' Gives indices 0 to 16. Index 0 is never filled, and boxes 1 to 16 match the loop in
         ' Visualizza_Immagine_Celle2048.
         ReDim Mat4x4Pict_2040(16)
-        left = 12
+        top = 12
         x = 0
         For i As Integer = 1 To 4
-            top = 13
+            left = 13
             For j As Integer = 1 To 4
                 x += 1
                 Mat4x4Pict_2040(x) = New PictureBox
                 Me.Mat4x4Pict_2040(x).AutoSize = False
                 Me.Mat4x4Pict_2040(x).Font = New Font("Arial", 12, FontStyle.Bold)
                 Me.Mat4x4Pict_2040(x).Size = New Size(84, 84)
-                ' "top" is used as the X coordinate and "left" as Y, so j moves across and i moves
-                ' down. Each step is 86 = 84 box plus 2 gap. For example, cell 2-3 sits at X
-                ' 13+2*86=185, Y 12+86=98.
-                Me.Mat4x4Pict_2040(x).Location = New Point(top, left)
+                ' j moves across and i moves down. Each step is 86 = 84 box plus 2 gap. For example,
+                ' cell 2-3 sits at X 13+2*86=185, Y 12+86=98.
+                Me.Mat4x4Pict_2040(x).Location = New Point(left, top)
                 Me.Mat4x4Pict_2040(x).BackColor = Color.Bisque
                 Me.Mat4x4Pict_2040(x).ForeColor = Color.Maroon
                 Me.Mat4x4Pict_2040(x).Name = "Cella_" & i.ToString & "-" & j.ToString
@@ -129,15 +128,15 @@ Public Class Form1
                 Me.Mat4x4Pict_2040(x).BackgroundImageLayout = ImageLayout.Center
                 Panel1.Controls.Add(Me.Mat4x4Pict_2040(x))
                 If x Mod 3 = 0 Then
-                    top = top + (84 + 2)   '14 riga
+                    left = left + (84 + 2)   '14 riga
                 Else
-                    top = top + (84 + 2)  '13 riga
+                    left = left + (84 + 2)  '13 riga
                 End If
             Next
             If i Mod 3 = 0 Then
-                left = left + (84 + 2)   '14 riga
+                top = top + (84 + 2)   '14 riga
             Else
-                left = left + (84 + 2)  '13 riga
+                top = top + (84 + 2)  '13 riga
             End If
         Next
     End Sub
@@ -342,12 +341,12 @@ Public Class Form1
     Sub cambia_colore_P(sender As Object)
 
         ' Relies on the button Tags "L", "R", "U", "D" set in the designer.
-        Dim reverse As String = sender.tag
+        Dim Direz As String = sender.tag
         But_L.BackColor = Color.White
         But_R.BackColor = Color.White
         But_UP.BackColor = Color.White
         But_Down.BackColor = Color.White
-        Select Case reverse
+        Select Case Direz
             Case "L"
                 But_L.BackColor = Color.Blue
             Case "R"
@@ -698,50 +697,50 @@ Public Class Form1
     ''' </summary>
     Sub verifica_Mosse(ByRef Matr2048(,) As Integer)
         Application.DoEvents()
-        Dim qc As Boolean = False
+        Dim Ver_Mosse As Boolean = False
         Dim x, y As Integer
         '  Qualche cella è libera?
         For x = 1 To 4
             For y = 1 To 4
                 ' An empty cell alone means a move is still possible.
-                If Matr2048(x, y) = 1 Then qc = True
+                If Matr2048(x, y) = 1 Then Ver_Mosse = True
             Next
         Next
         '  Qualche movimento _L___R ???
         For x = 1 To 4
             For y = 1 To 3
                 ' Equal horizontal neighbours can still merge.
-                If Matr2048(x, y) = Matr2048(x, y + 1) Then qc = True
+                If Matr2048(x, y) = Matr2048(x, y + 1) Then Ver_Mosse = True
             Next
         Next
         '  Qualche movimento _U___D
         For x = 1 To 3
             For y = 4 To 1 Step -1
-                If Matr2048(x, y) = Matr2048(x + 1, y) Then qc = True
+                If Matr2048(x, y) = Matr2048(x + 1, y) Then Ver_Mosse = True
             Next
         Next
 
         ' A message box is shown only in manual play. In auto-play the result goes into the flags
         ' below.
-        If qc = False And AutoOn = False Then
+        If Ver_Mosse = False And AutoOn = False Then
             Sleep(100)
             Suono1.play()
             Application.DoEvents()
             MsgBox(" Non ci sono coppie possibili, Cambia pulsante o Ritenta ")
             Exit Sub
-        ElseIf qc = False And AutoOn = True Then
+        ElseIf Ver_Mosse = False And AutoOn = True Then
             Mosse_Auto = False
             Application.DoEvents()
         End If
         ' In auto-play, this direction is stuck but others still work. Button_Auto_Click then may
         ' try an upward move.
-        If Scambio_ok = False And AutoOn = True And qc = True Then
+        If Scambio_ok = False And AutoOn = True And Ver_Mosse = True Then
             Mosse_Auto = False
             Application.DoEvents()
         End If
         ' Scambio_ok is always False here, so in auto-play a board with no moves left ends the
         ' auto loop.
-        If Scambio_ok = False And AutoOn = True And qc = False Then
+        If Scambio_ok = False And AutoOn = True And Ver_Mosse = False Then
             AutoOn = False
             Application.DoEvents()
         End If
@@ -752,21 +751,21 @@ Public Class Form1
     ''' </summary>
     Sub Random_Matrice4x4_2048(ByRef Matr2048(,) As Integer)
 
-        Dim y_x, x_y As Integer
+        Dim x, y As Integer
         Dim Casuale As New Random()
-        Dim Vettore4 As Integer() = {1, 2, 3, 4}
-        Dim Vettore3 As Integer() = {1, 2, 3, 4}
+        Dim Righe As Integer() = {1, 2, 3, 4}
+        Dim Colonne As Integer() = {1, 2, 3, 4}
         Application.DoEvents()
         Do
-            y_x = Vettore4(Casuale.Next(0, 4))
-            x_y = Vettore3(Casuale.Next(0, 4))
+            x = Righe(Casuale.Next(0, 4))
+            y = Colonne(Casuale.Next(0, 4))
 
-            If Matr2048(y_x, x_y) = 1 Then
-                Matr2048(y_x, x_y) = 2
-                ' On the first call after a reset, the flag flips and the loop runs again, placing
-                ' a second tile.
-                If Stato_eventi = 0 Then
-                    Stato_eventi = 1
+            If Matr2048(x, y) = 1 Then
+                Matr2048(x, y) = 2
+                ' On the first call after a reset, the state turns from Azzerato to Avviato and the
+                ' loop runs again, placing a second tile.
+                If Stato_eventi = Stato.Azzerato Then
+                    Stato_eventi = Stato.Avviato
                     Application.DoEvents()
                 Else
                     Exit Do
@@ -780,12 +779,12 @@ Public Class Form1
     Sub Visualizza_Immagine_Celle2048(ByRef Matr2048(,) As Integer)
         Dim n As Integer
         Dim x, y As Integer
-        Dim Forma_curr As String = ""
+        Dim Coppia_Ij As String = ""
         For n = 1 To 16
-            Forma_curr = Me.Mat4x4Pict_2040(n).Tag
+            Coppia_Ij = Me.Mat4x4Pict_2040(n).Tag
             For x = 1 To 4
                 For y = 1 To 4
-                    If x & "-" & y = Forma_curr Then
+                    If x & "-" & y = Coppia_Ij Then
                         ' Image index k shows the value 2^(k+1). Any other value leaves the box's
                         ' previous image in place.
                         Select Case Matr2048(x, y)
@@ -855,7 +854,7 @@ Public Class Form1
 
         ' While the score is above the stored record, the settings are rewritten and saved on
         ' every redraw.
-        If Punteggio - CInt(My.Settings.Record) > 0 Then
+        If Punteggio - My.Settings.Record > 0 Then
             Giocatore = TextBox_Nome.Text
             My.Settings.Record = Punteggio
             My.Settings.Mosse_Rec = mosse
@@ -887,8 +886,8 @@ Public Class Form1
     End Sub
 
     Private Sub AzzeraToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AzzeraToolStripMenuItem.Click
-        ' Zeroing the flag makes the reset board start with two tiles.
-        Stato_eventi = 0
+        ' Setting the state back to Azzerato makes the reset board start with two tiles.
+        Stato_eventi = Stato.Azzerato
         Punteggio = 0
         mosse = 0
         Max_Potenza_Raggiunta = 2
