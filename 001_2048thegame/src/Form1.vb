@@ -550,12 +550,10 @@ Public Class Form1
 
     Function Rand_2_4() As Integer
         Dim Ransol As New Random(Guid.NewGuid().GetHashCode())
-        Dim Itran As Integer
         ' Four of the five entries are 2, so a new tile is 2 with probability 4/5 and 4 with
         ' probability 1/5.
         Dim aRandSol() As Integer = {2, 2, 2, 2, 4}
-        Itran = aRandSol(Ransol.Next(0, 5))
-        Return Itran
+        Return aRandSol(Ransol.Next(0, 5))
     End Function
 
 
@@ -634,7 +632,7 @@ Public Class Form1
             Case 8192
                 PictureBox1.Image = ImageList1.Images(12)
         End Select
-        Dim Parz As Integer = Punteggio - CInt(My.Settings.Record)
+        Dim Parz As Integer = Punteggio - My.Settings.Record
         ' Runs on every redraw while the score is above the saved record, so the record, moves,
         ' name and max value are saved again after each move. The sound and red label happen once,
         ' because Nuovo_Record is only set back to False at load.
@@ -676,9 +674,9 @@ Public Class Form1
     End Sub
 
     Private Sub Timer1_Tick(eventSender As Object, eventArgs As EventArgs) Handles Timer1.Tick
-        ' Stato.Azzerato is 0, so this tests for "no move yet". Until the first move the clock is
-        ' shown and Partenza keeps resetting, so elapsed time counts from the first move.
-        If mosse = Stato.Azzerato Then
+        ' Until the first move the clock is shown and Partenza keeps resetting, so elapsed time
+        ' counts from the first move.
+        If mosse = 0 Then
             lblInfo.Text = DateTime.Now.ToString()
             Partenza = Date.Now
         Else
