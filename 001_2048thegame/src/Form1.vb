@@ -34,7 +34,7 @@ Public Class Form1
     Public Move_U As Boolean
     Public Move_D As Boolean
     Public Mosse_Auto As Boolean
-    Public Mat4x4Pict_2040(-1) As PictureBox
+    Public Mat4x4Pict_2048(-1) As PictureBox
     ''' <summary>
     ''' The board uses indices 1 to 4 only, so row 0 and column 0 are never read. An empty cell
     ''' holds 1, never 0, which is why every occupancy test in this form is "&gt; 1".
@@ -96,27 +96,27 @@ Public Class Form1
         Dim X, Y, cont2, zoom As Integer
         Panel1.Controls.Clear()
         ' Slots 1 to 16 hold the cells in row-major order, and slot 0 stays unused.
-        ReDim Mat4x4Pict_2040(16)     ' - ricostruisce i 4x4 esatti dinamicamente...
+        ReDim Mat4x4Pict_2048(16)     ' - ricostruisce i 4x4 esatti dinamicamente...
         Y = 12 : cont2 = 0 : zoom = 84  'x e y
         For i = 1 To 4
             X = 13
             For j = 1 To 4
                 cont2 += 1
-                Mat4x4Pict_2040(cont2) = New PictureBox
+                Mat4x4Pict_2048(cont2) = New PictureBox
                 'dimmensiona
-                Mat4x4Pict_2040(cont2).AutoSize = False
-                Mat4x4Pict_2040(cont2).Font = New Font("Arial", 12, FontStyle.Bold)
-                Mat4x4Pict_2040(cont2).Size = New Size(zoom, zoom)
-                Mat4x4Pict_2040(cont2).Location = New Point(X, Y)
-                Mat4x4Pict_2040(cont2).BackColor = Color.Bisque
-                Mat4x4Pict_2040(cont2).ForeColor = Color.Maroon
+                Mat4x4Pict_2048(cont2).AutoSize = False
+                Mat4x4Pict_2048(cont2).Font = New Font("Arial", 12, FontStyle.Bold)
+                Mat4x4Pict_2048(cont2).Size = New Size(zoom, zoom)
+                Mat4x4Pict_2048(cont2).Location = New Point(X, Y)
+                Mat4x4Pict_2048(cont2).BackColor = Color.Bisque
+                Mat4x4Pict_2048(cont2).ForeColor = Color.Maroon
                 ' The Tag "row-column" is the only link between a PictureBox and its matrix cell.
                 ' Visualizza_Immagine_Celle2048 matches on it, so the format must stay the same.
-                Mat4x4Pict_2040(cont2).Name = "Cella_" & i.ToString & "-" & j.ToString
-                Mat4x4Pict_2040(cont2).Text = j.ToString
-                Mat4x4Pict_2040(cont2).Tag = i.ToString & "-" & j.ToString
-                Mat4x4Pict_2040(cont2).BackgroundImageLayout = ImageLayout.Center
-                Panel1.Controls.Add(Mat4x4Pict_2040(cont2)) 'aggiunge al panel 1
+                Mat4x4Pict_2048(cont2).Name = "Cella_" & i.ToString & "-" & j.ToString
+                Mat4x4Pict_2048(cont2).Text = j.ToString
+                Mat4x4Pict_2048(cont2).Tag = i.ToString & "-" & j.ToString
+                Mat4x4Pict_2048(cont2).BackgroundImageLayout = ImageLayout.Center
+                Panel1.Controls.Add(Mat4x4Pict_2048(cont2)) 'aggiunge al panel 1
                 ' Both branches step by zoom + 2 = 86 px, so columns start at X = 13, 99, 185, 271
                 ' and rows at Y = 12, 98, 184, 270. The last cell ends at 355, inside the 369 px
                 ' panel.
@@ -561,43 +561,43 @@ Public Class Form1
     Sub Visualizza_Immagine_Celle2048(ByRef Matr2048(,) As Integer)
         For i = 1 To 16
             Dim Coppia_Ij As String = ""
-            Coppia_Ij = Mat4x4Pict_2040(i).Tag
+            Coppia_Ij = Mat4x4Pict_2048(i).Tag
             For j = 1 To 4
                 For h = 1 To 4
                     Dim Key As String = j & "-" & h
                     If Key = Coppia_Ij Then
                         Select Case Matr2048(j, h)
                             Case 1
-                                Mat4x4Pict_2040(i).Image = Nothing
+                                Mat4x4Pict_2048(i).Image = Nothing
                             Case 2
                                 ' ImageList1 index k shows value 2^(k+1): 2 is index 0 and 2048 =
                                 ' 2^11 is index 10. Value 1 clears the image, and any value not
                                 ' listed keeps the previous image.
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(0)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(0)
                             Case 4
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(1)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(1)
                             Case 8
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(2)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(2)
                             Case 16
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(3)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(3)
                             Case 32
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(4)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(4)
                             Case 64
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(5)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(5)
                             Case 128
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(6)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(6)
                             Case 256
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(7)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(7)
                             Case 512
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(8)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(8)
                             Case 1024
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(9)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(9)
                             Case 2048
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(10)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(10)
                             Case 4096
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(11)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(11)
                             Case 8192
-                                Mat4x4Pict_2040(i).Image = ImageList1.Images(12)
+                                Mat4x4Pict_2048(i).Image = ImageList1.Images(12)
                         End Select
                     End If
                 Next

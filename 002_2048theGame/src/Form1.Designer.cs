@@ -24,7 +24,7 @@ namespace _2048__the_Game {
         public int mosse = 0;
         public int Record = 0;
         public string Giocatore;
-        public System.Windows.Forms.PictureBox[] Mat4x4Pict_2040 = { };
+        public System.Windows.Forms.PictureBox[] Mat4x4Pict_2048 = { };
         public int[,] Matrice4x4 = new int[5, 5];
         public int[,] Matrice_Back1 = new int[5, 5];
         public int[] Potenze_del_2 = { 2, 4, 8, 16, 32, 64, 128, 256, 512, 1024, 2048, 4096, 8192 };

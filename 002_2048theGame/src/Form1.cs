@@ -68,7 +68,7 @@ namespace _2048__the_Game
             // This creates 16 cells of 84 px with a 2 px gap, starting at (13,12). The cell in row
             // i, column j is at index m = (i-1)*4 + (j-1). For example, cell 2-3 is m=6 at x = 13
             // + 2*86 = 185, y = 12 + 86 = 98.
-            this.Mat4x4Pict_2040 = new System.Windows.Forms.PictureBox[16];
+            this.Mat4x4Pict_2048 = new System.Windows.Forms.PictureBox[16];
             int IndiceXX = 0;
             int IndiceYY = 0;
             int m = 0;
@@ -82,18 +82,18 @@ namespace _2048__the_Game
                 IndiceXX =13;
                 for ( int j= 1; j <= 4; j++)
                 {
-                    this.Mat4x4Pict_2040[m] = new System.Windows.Forms.PictureBox();
-                    this.Mat4x4Pict_2040[m].AutoSize = false;
-                    this.Mat4x4Pict_2040[m].Font = new System.Drawing.Font("Arial", 12f, System.Drawing.FontStyle.Bold);
-                    this.Mat4x4Pict_2040[m].Size = new System.Drawing.Size(n, n);
-                    this.Mat4x4Pict_2040[m].Location = new System.Drawing.Point(IndiceXX, IndiceYY);
-                    this.Mat4x4Pict_2040[m].BackColor = System.Drawing.Color.Bisque;
-                    this.Mat4x4Pict_2040[m].ForeColor = System.Drawing.Color.Maroon;
-                    this.Mat4x4Pict_2040[m].Name = "Cella_" + Convert.ToString(i) + "-" + Convert.ToString(j);
-                    this.Mat4x4Pict_2040[m].Text = Convert.ToString(j);
-                    this.Mat4x4Pict_2040[m].Tag = Convert.ToString(i) + "-" + Convert.ToString(j);
-                    this.Mat4x4Pict_2040[m].BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center;
-                    Panel1.Controls.Add(this.Mat4x4Pict_2040[m]);
+                    this.Mat4x4Pict_2048[m] = new System.Windows.Forms.PictureBox();
+                    this.Mat4x4Pict_2048[m].AutoSize = false;
+                    this.Mat4x4Pict_2048[m].Font = new System.Drawing.Font("Arial", 12f, System.Drawing.FontStyle.Bold);
+                    this.Mat4x4Pict_2048[m].Size = new System.Drawing.Size(n, n);
+                    this.Mat4x4Pict_2048[m].Location = new System.Drawing.Point(IndiceXX, IndiceYY);
+                    this.Mat4x4Pict_2048[m].BackColor = System.Drawing.Color.Bisque;
+                    this.Mat4x4Pict_2048[m].ForeColor = System.Drawing.Color.Maroon;
+                    this.Mat4x4Pict_2048[m].Name = "Cella_" + Convert.ToString(i) + "-" + Convert.ToString(j);
+                    this.Mat4x4Pict_2048[m].Text = Convert.ToString(j);
+                    this.Mat4x4Pict_2048[m].Tag = Convert.ToString(i) + "-" + Convert.ToString(j);
+                    this.Mat4x4Pict_2048[m].BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center;
+                    Panel1.Controls.Add(this.Mat4x4Pict_2048[m]);
 
                     IndiceXX = IndiceXX + n + 2;
                     m++;
@@ -872,7 +872,7 @@ namespace _2048__the_Game
             {
                 // Tags have the form "row-column", as set when the grid is built. They are used to
                 // find the matrix cell for each picture box.
-                STags = Convert.ToString(Mat4x4Pict_2040[k].Tag);
+                STags = Convert.ToString(Mat4x4Pict_2048[k].Tag);
                 for (int i = 1; i <= 4; i++)
                 {
                     for (int j = 1; j <= 4; j++)
@@ -888,20 +888,20 @@ namespace _2048__the_Game
                             // outside this list leaves the previous image in place.
                             switch (Matr2048[i, j])
                             {
-                                case 1: Mat4x4Pict_2040[k].Image = null; break;
-                                case 2: Mat4x4Pict_2040[k].Image = ImageList1.Images[0]; break;
-                                case 4: Mat4x4Pict_2040[k].Image = ImageList1.Images[1]; break;
-                                case 8: Mat4x4Pict_2040[k].Image = ImageList1.Images[2]; break;
-                                case 16: Mat4x4Pict_2040[k].Image = ImageList1.Images[3]; break;
-                                case 32: Mat4x4Pict_2040[k].Image = ImageList1.Images[4]; break;
-                                case 64: Mat4x4Pict_2040[k].Image = ImageList1.Images[5]; break;
-                                case 128: Mat4x4Pict_2040[k].Image = ImageList1.Images[6]; break;
-                                case 256: Mat4x4Pict_2040[k].Image = ImageList1.Images[7]; break;
-                                case 512: Mat4x4Pict_2040[k].Image = ImageList1.Images[8]; break;
-                                case 1024: Mat4x4Pict_2040[k].Image = ImageList1.Images[9]; break;
-                                case 2048: Mat4x4Pict_2040[k].Image = ImageList1.Images[10]; break;
-                                case 4096: Mat4x4Pict_2040[k].Image = ImageList1.Images[11]; break;
-                                case 8192: Mat4x4Pict_2040[k].Image = ImageList1.Images[12]; break;
+                                case 1: Mat4x4Pict_2048[k].Image = null; break;
+                                case 2: Mat4x4Pict_2048[k].Image = ImageList1.Images[0]; break;
+                                case 4: Mat4x4Pict_2048[k].Image = ImageList1.Images[1]; break;
+                                case 8: Mat4x4Pict_2048[k].Image = ImageList1.Images[2]; break;
+                                case 16: Mat4x4Pict_2048[k].Image = ImageList1.Images[3]; break;
+                                case 32: Mat4x4Pict_2048[k].Image = ImageList1.Images[4]; break;
+                                case 64: Mat4x4Pict_2048[k].Image = ImageList1.Images[5]; break;
+                                case 128: Mat4x4Pict_2048[k].Image = ImageList1.Images[6]; break;
+                                case 256: Mat4x4Pict_2048[k].Image = ImageList1.Images[7]; break;
+                                case 512: Mat4x4Pict_2048[k].Image = ImageList1.Images[8]; break;
+                                case 1024: Mat4x4Pict_2048[k].Image = ImageList1.Images[9]; break;
+                                case 2048: Mat4x4Pict_2048[k].Image = ImageList1.Images[10]; break;
+                                case 4096: Mat4x4Pict_2048[k].Image = ImageList1.Images[11]; break;
+                                case 8192: Mat4x4Pict_2048[k].Image = ImageList1.Images[12]; break;
                             }
 
                         }

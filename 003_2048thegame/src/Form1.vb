@@ -15,7 +15,7 @@ Public Class Form1
     Public Move_U As Boolean
     Public Move_D As Boolean
     Public Mosse_Auto As Boolean
-    Public Mat4x4Pict_2040() As PictureBox = {}
+    Public Mat4x4Pict_2048() As PictureBox = {}
 
     ''' <summary>
     ''' Only indices 1 to 4 are used; row 0 and column 0 stay unused. The first index is the row (1
@@ -104,29 +104,29 @@ Public Class Form1
         Call Panel1.Controls.Clear()
         ' Gives indices 0 to 16. Index 0 is never filled, and boxes 1 to 16 match the loop in
         ' Visualizza_Immagine_Celle2048.
-        ReDim Mat4x4Pict_2040(16)
+        ReDim Mat4x4Pict_2048(16)
         top = 12
         x = 0
         For i As Integer = 1 To 4
             left = 13
             For j As Integer = 1 To 4
                 x += 1
-                Mat4x4Pict_2040(x) = New PictureBox
-                Me.Mat4x4Pict_2040(x).AutoSize = False
-                Me.Mat4x4Pict_2040(x).Font = New Font("Arial", 12, FontStyle.Bold)
-                Me.Mat4x4Pict_2040(x).Size = New Size(84, 84)
+                Mat4x4Pict_2048(x) = New PictureBox
+                Me.Mat4x4Pict_2048(x).AutoSize = False
+                Me.Mat4x4Pict_2048(x).Font = New Font("Arial", 12, FontStyle.Bold)
+                Me.Mat4x4Pict_2048(x).Size = New Size(84, 84)
                 ' j moves across and i moves down. Each step is 86 = 84 box plus 2 gap. For example,
                 ' cell 2-3 sits at X 13+2*86=185, Y 12+86=98.
-                Me.Mat4x4Pict_2040(x).Location = New Point(left, top)
-                Me.Mat4x4Pict_2040(x).BackColor = Color.Bisque
-                Me.Mat4x4Pict_2040(x).ForeColor = Color.Maroon
-                Me.Mat4x4Pict_2040(x).Name = "Cella_" & i.ToString & "-" & j.ToString
-                Me.Mat4x4Pict_2040(x).Text = j.ToString
+                Me.Mat4x4Pict_2048(x).Location = New Point(left, top)
+                Me.Mat4x4Pict_2048(x).BackColor = Color.Bisque
+                Me.Mat4x4Pict_2048(x).ForeColor = Color.Maroon
+                Me.Mat4x4Pict_2048(x).Name = "Cella_" & i.ToString & "-" & j.ToString
+                Me.Mat4x4Pict_2048(x).Text = j.ToString
                 ' Visualizza_Immagine_Celle2048 finds each box's matrix cell through this
                 ' "row-column" tag.
-                Me.Mat4x4Pict_2040(x).Tag = i.ToString & "-" & j.ToString
-                Me.Mat4x4Pict_2040(x).BackgroundImageLayout = ImageLayout.Center
-                Panel1.Controls.Add(Me.Mat4x4Pict_2040(x))
+                Me.Mat4x4Pict_2048(x).Tag = i.ToString & "-" & j.ToString
+                Me.Mat4x4Pict_2048(x).BackgroundImageLayout = ImageLayout.Center
+                Panel1.Controls.Add(Me.Mat4x4Pict_2048(x))
                 If x Mod 3 = 0 Then
                     left = left + (84 + 2)   '14 riga
                 Else
@@ -781,7 +781,7 @@ Public Class Form1
         Dim x, y As Integer
         Dim Coppia_Ij As String = ""
         For n = 1 To 16
-            Coppia_Ij = Me.Mat4x4Pict_2040(n).Tag
+            Coppia_Ij = Me.Mat4x4Pict_2048(n).Tag
             For x = 1 To 4
                 For y = 1 To 4
                     If x & "-" & y = Coppia_Ij Then
@@ -789,33 +789,33 @@ Public Class Form1
                         ' previous image in place.
                         Select Case Matr2048(x, y)
                             Case 1
-                                Me.Mat4x4Pict_2040(n).Image = Nothing
+                                Me.Mat4x4Pict_2048(n).Image = Nothing
                             Case 2
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(0)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(0)
                             Case 4
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(1)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(1)
                             Case 8
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(2)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(2)
                             Case 16
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(3)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(3)
                             Case 32
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(4)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(4)
                             Case 64
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(5)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(5)
                             Case 128
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(6)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(6)
                             Case 256
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(7)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(7)
                             Case 512
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(8)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(8)
                             Case 1024
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(9)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(9)
                             Case 2048
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(10)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(10)
                             Case 4096
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(11)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(11)
                             Case 8192
-                                Me.Mat4x4Pict_2040(n).Image = ImageList1.Images(12)
+                                Me.Mat4x4Pict_2048(n).Image = ImageList1.Images(12)
 
                         End Select
                     End If
